@@ -403,7 +403,7 @@
         Me.lbCOM.Location = New System.Drawing.Point(24, 8)
         Me.lbCOM.Name = "lbCOM"
         Me.lbCOM.ScrollAlwaysVisible = True
-        Me.lbCOM.Size = New System.Drawing.Size(96, 18)
+        Me.lbCOM.Size = New System.Drawing.Size(96, 22)
         Me.lbCOM.TabIndex = 28
         '
         'Label1
