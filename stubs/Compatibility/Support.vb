@@ -34,7 +34,16 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         ' Modal 1 shows the form as a dialog of OwnerForm, 0 shows it modeless.
         Public Sub ShowForm(ByVal Form As Form, Optional ByVal Modal As Integer = 0, Optional ByVal OwnerForm As Form = Nothing)
             If Modal = 1 Then
+                ' Mono leaves the other forms disabled when a modal form ends by hiding itself, so
+                ' those that were enabled are enabled again, as they are once a modal form is gone.
+                Dim WereEnabled As New List(Of Form)
+                For Each Other As Form In Application.OpenForms
+                    If Other.Enabled Then WereEnabled.Add(Other)
+                Next
                 Form.ShowDialog(OwnerForm)
+                For Each Other As Form In WereEnabled
+                    Other.Enabled = True
+                Next
             Else
                 Form.Show(OwnerForm)
             End If

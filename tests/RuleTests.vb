@@ -1,0 +1,2 @@
+Module RuleTests
+End Module
