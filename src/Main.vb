@@ -345,7 +345,7 @@ tExit:
 							Add_Text("Voltage Selection Set to 12V Load OK.")
 						Else
 							If VoltageArguments = Chr(24) Then
-								Add_Text("VoltageSelection Set to 24V Load OK.")
+								Add_Text("Voltage Selection Set to 24V Load OK.")
 							Else
 								Add_Text("Voltage Selection Set to Unknown Value OK.")
 							End If
