@@ -2,7 +2,7 @@
 ''' Runs every test in turn on the UI thread against the box stand-in (started by tests/run, linked
 ''' as COM3 in this folder), prints the failures and ends with "N passed, N failed".
 ''' "Tests.exe exit LOGFILE" is the child that JobTests.Job21 starts: the program with a log open,
-''' closed by its main window.
+''' closed by its main window. TESTS=pattern (Like) runs only the tests it names, after the first three jobs.
 ''' </summary>
 Module Harness
     Public ReadOnly Folder As String = My.Application.Info.DirectoryPath
@@ -17,7 +17,12 @@ Module Harness
         For Each Kind As Type In {GetType(JobTests), GetType(RuleTests)}
             Dim Tests As MethodInfo() = Kind.GetMethods(BindingFlags.Public Or BindingFlags.Static)
             Array.Sort(Tests, Function(A, B) A.MetadataToken.CompareTo(B.MetadataToken))
-            For Each Test As MethodInfo In Tests
+            For Each Test As MethodInfo In Tests.Where(Function(T) T.Name Like "Job0[123]_*" Or T.Name Like If(Environment.GetEnvironmentVariable("TESTS"), "*"))
+                Dim Watchdog As New Threading.Timer(
+                    Sub()
+                        Console.WriteLine("FAIL " & Test.Name & ": still running after 120 s")
+                        Environment.Exit(1)
+                    End Sub, Nothing, 120000, Threading.Timeout.Infinite)
                 Try
                     If fTopForm IsNot Nothing Then fTopForm.tTerminalWindow.Text = ""
                     Test.Invoke(Nothing, Nothing)
@@ -27,6 +32,7 @@ Module Harness
                     Failed += 1
                     Console.WriteLine("FAIL " & Test.Name & ": " & Ex.InnerException.Message)
                 End Try
+                Watchdog.Dispose()
             Next
         Next
         Console.WriteLine(Passed & " passed, " & Failed & " failed")
@@ -101,18 +107,18 @@ Module Harness
         End If
     End Sub
 
-    ' Runs Act, answering the first message box or dialog that it opens with the button Button,
+    ' Runs Act, answering the message box or dialog that it opens (a message box first) with the button Button,
     ' and returns the message box's text.
     Public Function Answer(ByVal Button As String, ByVal Act As Action) As String
         Dim Said As String = Nothing
         Dim Finder As New Timer With {.Interval = 50}
         AddHandler Finder.Tick,
             Sub()
-                For Each Shown As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                For Each Shown As Form In Application.OpenForms.Cast(Of Form)().OrderBy(Function(F) MessageOf(F) Is Nothing).ToArray()
                     Dim Target As Button = FindButton(Shown, Button)
                     If Shown.Visible And Target IsNot Nothing Then
                         Finder.Stop()
-                        Dim Message As PropertyInfo = Shown.GetType().GetProperty("UIAMessage", BindingFlags.NonPublic Or BindingFlags.Instance)
+                        Dim Message As PropertyInfo = MessageOf(Shown)
                         Said = If(Message Is Nothing, Shown.Text, Message.GetValue(Shown, Nothing))
                         Target.PerformClick()
                         Exit For
@@ -126,6 +132,11 @@ Module Harness
         Return Said
     End Function
 
+    ' Mono's message box form keeps its text here.
+    Private Function MessageOf(ByVal Shown As Form) As PropertyInfo
+        Return Shown.GetType().GetProperty("UIAMessage", BindingFlags.NonPublic Or BindingFlags.Instance)
+    End Function
+
     Private Function FindButton(ByVal Parent As Control, ByVal Text As String) As Button
         For Each Child As Control In Parent.Controls
             If TypeOf Child Is Button AndAlso Child.Text.Replace("&", "") = Text Then Return Child
@@ -136,7 +147,8 @@ Module Harness
     End Function
 
     ' Runs Act once Shown is on the screen (a modal form's own loop runs it), on the second tick
-    ' that finds it there, so that its Load, which may run DoEvents, is over.
+    ' that finds it there, so that its Load, which may run DoEvents, is over; outside the tick, as
+    ' Mono fires no timer while another one's tick runs.
     Public Sub WhenShown(ByVal Shown As Form, ByVal Act As Action)
         Dim Poll As New Timer With {.Interval = 50}
         Dim Seen As Integer = 0
@@ -145,7 +157,7 @@ Module Harness
                 If Shown.Visible Then Seen += 1
                 If Seen = 2 Then
                     Poll.Stop()
-                    Act()
+                    Shown.BeginInvoke(Act)
                 End If
             End Sub
         Poll.Start()
