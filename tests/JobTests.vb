@@ -237,7 +237,8 @@ Module JobTests
     Public Sub Job21_Exit()
         Dim LogFile As String = Path.Combine(Folder, "job21.log")
         File.Delete(LogFile)
-        Dim Child As Process = Process.Start("mono", """" & Assembly.GetExecutingAssembly().Location & """ exit """ & LogFile & """")
+        ' Run from another folder, so that its start probes no port of this one's box.
+        Dim Child As Process = Process.Start(New ProcessStartInfo("mono", """" & Assembly.GetExecutingAssembly().Location & """ exit """ & LogFile & """") With {.UseShellExecute = False, .WorkingDirectory = Path.GetTempPath()})
         Check(Child.WaitForExit(30000) AndAlso Child.ExitCode = 0, "the program did not end")
         Dim Lines As String() = File.ReadAllLines(LogFile)
         Check(Lines.Length = 2 And Lines(1).EndsWith(": last line"), "log not closed with all its lines: " & String.Join("|", Lines))
