@@ -2,7 +2,7 @@
 ''' Runs every test in turn on the UI thread against the box stand-in (started by tests/run, linked
 ''' as COM3 in this folder), prints the failures and ends with "N passed, N failed".
 ''' "Tests.exe exit LOGFILE" is the child that JobTests.Job21 starts: the program with a log open,
-''' closed by its main window. TESTS=pattern (Like) runs only the tests it names, after the first three jobs.
+''' closed by its main window.
 ''' </summary>
 Module Harness
     Public ReadOnly Folder As String = My.Application.Info.DirectoryPath
@@ -17,7 +17,7 @@ Module Harness
         For Each Kind As Type In {GetType(JobTests), GetType(RuleTests)}
             Dim Tests As MethodInfo() = Kind.GetMethods(BindingFlags.Public Or BindingFlags.Static)
             Array.Sort(Tests, Function(A, B) A.MetadataToken.CompareTo(B.MetadataToken))
-            For Each Test As MethodInfo In Tests.Where(Function(T) T.Name Like "Job0[123]_*" Or T.Name Like If(Environment.GetEnvironmentVariable("TESTS"), "*"))
+            For Each Test As MethodInfo In Tests
                 Dim Watchdog As New Threading.Timer(
                     Sub()
                         Console.WriteLine("FAIL " & Test.Name & ": still running after 120 s")

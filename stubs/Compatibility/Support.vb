@@ -50,7 +50,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         End Sub
 
         Public Function GetItemString(ByVal ListControl As ComboBox, ByVal Index As Integer) As String
-            If Index < 0 Or Index >= ListControl.Items.Count Then Return ""
             Return ListControl.GetItemText(ListControl.Items(Index))
         End Function
     End Module
