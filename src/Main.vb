@@ -622,8 +622,9 @@ ConnectionLostError:  ' The port has probably been disconnected
 			GoTo ShowText
 LogErr:  ' Can't save to log file, show message
 			On Error Resume Next
+			logging = False
 			MsgBox("Error Saving to Log File!  Saved " & VB6.Format(logfilesize, "#0") & " bytes already.", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Error")
-			' The log is closed after a write failure, but logging is left as it is.
+			' The log is closed after a write failure, and logging ends with it.
 			On Error GoTo CannotCloseLog
 			FileClose(3)
 			GoTo ShowText

@@ -128,6 +128,9 @@ L5:     If Number_of_Messages > 0 Then
 		Exit Sub
 		
 L6:     MsgBox("File error modifying " & My.Application.Info.DirectoryPath & "\KWP2000.MSG.")
+		On Error Resume Next
+		FileClose(1)
+		FileClose(2)
 		Exit Sub
 
 	End Sub
@@ -275,10 +278,17 @@ WrongNum:
 					tMsgData(Index).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
 				Loop 
 			Else
-				' Drops the last character and writes the rest back into this byte's slot,
-				' left-padded with "0".
+				' Drops the last character and writes the rest back into this byte's slot, left-padded
+				' with "0", after padding Message up to that slot as tMsgData_TextChanged does.
 				tMsgData(Index).Text = Microsoft.VisualBasic.Left(tMsgData(Index).Text, Len(tMsgData(Index).Text) - 1)
 				Dim LineData As String
+				Do While Len(Message) < (MsgIndex + Index) * 3 + 3
+					If Len(Message) Mod 3 = 2 Then
+						Message = Message & " "
+					Else
+						Message = Message & "0"
+					End If
+				Loop
 				If MsgIndex + Index > 0 Then
 					LineData = Mid(Message, 1, (MsgIndex + Index) * 3)
 				Else

@@ -310,7 +310,7 @@ IN_GOOD:
 	End Sub
 	
 	Private Sub tBaud_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tBaud.TextChanged
-		Dim Temp As Long
+		Dim Temp As Double
 		
 		
 		Temp = Val(tBaud.Text)
@@ -331,7 +331,7 @@ IN_GOOD:
 	End Sub
 	
 	Private Sub tInter_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tInter.TextChanged
-		Dim Temp As Short
+		Dim Temp As Double
 		
 		
 		Temp = Val(tInter.Text)

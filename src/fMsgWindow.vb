@@ -122,7 +122,7 @@ err8_Renamed:
 		Do Until EOF(1)
 			Input(1, msgtext)
 			Number_of_Messages = Number_of_Messages + 1
-			If Number_of_Messages > 1000 Then
+			If Number_of_Messages > 1000 And Not EOF(1) Then
 				MsgBox(My.Application.Info.DirectoryPath & "\KWP2000.MSG has more than 1000 msgs!  We only have memory for 1000.")
 				Exit Do
 			End If

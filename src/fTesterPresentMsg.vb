@@ -27,6 +27,7 @@ Friend Class fTesterPresentMsg
 			Input(1, Current_Message_Text)
 			Number_of_Messages = Number_of_Messages + 1
 		End While 
+		If EOF(1) Then GoTo EndOfFileFound
 		MsgBox(My.Application.Info.DirectoryPath & "\KWP2000.MSG has more than 1000 msgs!  We only have memory for 1000.")
 		GoTo EndOfFileFound
 		

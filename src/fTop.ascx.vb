@@ -32,7 +32,7 @@ VBOBoo:
         On Error GoTo VBOBoo
         If Main.Logging Then
             Main.Logging = False
-            FileClose(2)
+            FileClose(3)
         End If
 VBOBoo:
         On Error Resume Next
@@ -1033,7 +1033,7 @@ VBOBarfy:
         If Not Main.Logging Then
             On Error GoTo VBOBoo2
             Me.CDSave.Title = "Select Log File to Save As"
-            Me.CDSave.ShowDialog()
+            If Me.CDSave.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
             On Error GoTo VBOBoo
             Main.logfilesize = 0
             ' File number 3 is the log file for the whole session. logfilesize starts from zero

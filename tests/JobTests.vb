@@ -29,6 +29,9 @@ Module JobTests
         Check(Saved("KWP2000.CFG")(10) = "9600", "baud not saved")
         Check(Saved("KWP2000.CFG")(11) = "5" And Saved("KWP2000.CFG")(4) = "16", "bad P4 or address saved")
         Check(Form.tInter.BackColor.ToArgb() = Red And Form.tTargetAddr.BackColor.ToArgb() = Red And Form.tBaud.BackColor.ToArgb() = White, "bad entries not red")
+        Form.tInter.Text = "40000"
+        Form.tBaud.Text = "99999999999999999999"
+        Check(Form.tInter.BackColor.ToArgb() = Red And Form.tBaud.BackColor.ToArgb() = Red And Saved("KWP2000.CFG")(10) = "9600", "numbers past a field's type not red")
         Restart()
         Check(BaudRate = 9600 And InterByteDelay = 5 And Target_Address = &H10, "KWP2000.CFG not read back")
         Form.tBaud.Text = "10400"
@@ -226,6 +229,8 @@ Module JobTests
         Check(Said.StartsWith("Log file size ") And Said.EndsWith(" saved to " & LogFile), "no log message: " & Said)
         Dim Lines As String() = File.ReadAllLines(LogFile)
         Check(Lines.Length = 2 And Lines(0).EndsWith(": TX: Clear Buffers") And Lines(1).EndsWith(": ISO-14230 Buffers cleared."), "log lines: " & String.Join("|", Lines))
+        Answer("Cancel", AddressOf My.Forms.fTop.bStartLog.PerformClick)
+        Check(Not Logging And File.ReadAllLines(LogFile).Length = 2, "a cancelled second start opened the last log again")
     End Sub
 
     Public Sub Job20_ClearTerminal()

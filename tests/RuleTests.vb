@@ -187,10 +187,12 @@ Module RuleTests
                 Raise(Form.tMsgData(1), "OnKeyPress", New KeyPressEventArgs(ChrW(8)))
                 Form.tMsgData(2).Text = ""
                 Raise(Form.tMsgData(2), "OnKeyPress", New KeyPressEventArgs(ChrW(8)))
+                Form.tMsgData(5).Text = "5G"
+                Raise(Form.tMsgData(5), "OnKeyPress", New KeyPressEventArgs(ChrW(8)))
                 Form.Command2.PerformClick()
             End Sub)
         List.Command1.PerformClick()
-        Check(Saved("KWP2000.MSG")(2) = "01 00", "edited bytes: " & Saved("KWP2000.MSG")(2))
+        Check(Saved("KWP2000.MSG")(2) = "01 00 00 00 00 05", "edited bytes: " & Saved("KWP2000.MSG")(2))
     End Sub
 
     ' A delete moves the repeating-message number with the messages after it.
