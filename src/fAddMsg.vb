@@ -51,15 +51,15 @@ Friend Class fAddMsg
 		Next j
 		
 		If Valid Then
-			' KWP2000.MSG is only opened when messages exist, and L5 closes it under the same
-			' condition.
+			' KWP2000.MSG is only opened when messages exist, and OpenTempOutputError closes it under
+			' the same condition.
 			If Number_of_Messages > 0 Then
-				On Error GoTo L4
+				On Error GoTo OpenMessageFileError
 				FileOpen(1, My.Application.Info.DirectoryPath & "\KWP2000.MSG", OpenMode.Input)
 			End If	
-			On Error GoTo L5
+			On Error GoTo OpenTempOutputError
 			FileOpen(2, My.Application.Info.DirectoryPath & "\KWP2000.TMP", OpenMode.Output)
-			On Error GoTo L6
+			On Error GoTo ModifyMessageFileError
 			' Copies the lines before the selected one unchanged into the temp file.
 			If Selected_Message > 1 And Number_of_Messages >= 1 Then
                 For j = 1 To Selected_Message - 1
@@ -87,17 +87,17 @@ Friend Class fAddMsg
 			If Selected_Message > Number_of_Messages Then
 				Number_of_Messages = Number_of_Messages + 1
 			End If
-			On Error GoTo L0
+			On Error GoTo TempInputError
 			' Copies the rebuilt temp file back over KWP2000.MSG line by line.
 			FileOpen(1, My.Application.Info.DirectoryPath & "\KWP2000.TMP", OpenMode.Input)
-			On Error GoTo L1
+			On Error GoTo WriteMessageFileError
 			FileOpen(2, My.Application.Info.DirectoryPath & "\KWP2000.MSG", OpenMode.Output)
 			Do While Not EOF(1)
 				Input(1, LineData)
 				PrintLine(2, LineData)
 			Loop 
 			FileClose(2)
-			On Error GoTo L0
+			On Error GoTo TempInputError
 			FileClose(1)
 			On Error Resume Next
 			Me.Hide()
@@ -107,27 +107,27 @@ Friend Class fAddMsg
 		On Error GoTo 0
         Return
 
-L0:     MsgBox(My.Application.Info.DirectoryPath & "\KWP2000.TMP could not be opened for input.")
+TempInputError: MsgBox(My.Application.Info.DirectoryPath & "\KWP2000.TMP could not be opened for input.")
 		Exit Sub
 		
-L1:     MsgBox("Error writing to " & My.Application.Info.DirectoryPath & "\KWP2000.MSG!")
-		On Error GoTo L2
+WriteMessageFileError: MsgBox("Error writing to " & My.Application.Info.DirectoryPath & "\KWP2000.MSG!")
+		On Error GoTo CloseTempFile
 		FileClose(2)
-L2:     On Error GoTo L3
+CloseTempFile: On Error GoTo FilesClosed
 		FileClose(1)
-L3:     On Error GoTo 0
+FilesClosed: On Error GoTo 0
 		Exit Sub
 		
-L4:     MsgBox("Could not open file " & My.Application.Info.DirectoryPath & "\KWP2000.MSG for reading.")
+OpenMessageFileError: MsgBox("Could not open file " & My.Application.Info.DirectoryPath & "\KWP2000.MSG for reading.")
 		Exit Sub
 		
-L5:     If Number_of_Messages > 0 Then
+OpenTempOutputError: If Number_of_Messages > 0 Then
 			FileClose(1)
 		End If	
 		MsgBox("Could not open file " & My.Application.Info.DirectoryPath & "\KWP2000.TMP for writing.")
 		Exit Sub
 		
-L6:     MsgBox("File error modifying " & My.Application.Info.DirectoryPath & "\KWP2000.MSG.")
+ModifyMessageFileError: MsgBox("File error modifying " & My.Application.Info.DirectoryPath & "\KWP2000.MSG.")
 		On Error Resume Next
 		FileClose(1)
 		FileClose(2)
@@ -154,7 +154,7 @@ L6:     MsgBox("File error modifying " & My.Application.Info.DirectoryPath & "\K
 		' A Selected_Message past the end starts a new, empty message. Otherwise the file is read
 		' up to that line, and the last line read becomes Message.
 		If Selected_Message <= Number_of_Messages Then
-			On Error GoTo L0
+			On Error GoTo ReadMessageFileError
 			FileOpen(1, My.Application.Info.DirectoryPath & "\KWP2000.MSG", OpenMode.Input)
 			For j = 1 To Selected_Message
 				Input(1, LineData)
@@ -167,7 +167,7 @@ L6:     MsgBox("File error modifying " & My.Application.Info.DirectoryPath & "\K
 		End If
 		Exit Sub
 
-L0: 
+ReadMessageFileError: 
 		On Error Resume Next
 		MsgBox("Error reading " & My.Application.Info.DirectoryPath & "\KWP2000.MSG!")
 		FileClose(1)

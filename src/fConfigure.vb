@@ -11,9 +11,9 @@ Friend Class fConfigure
 		
 		Dim sStr2 As String
 		sStr2 = ""
-		' Any error up to END_OF_ROUTINE jumps to L5. That includes Open failing on a missing or
-		' busy port. L5 reports the port name and paints lbCOM red.
-		On Error GoTo L5
+		' Any error up to END_OF_ROUTINE jumps to OPEN_PORT_FAILED. That includes Open failing on a
+		' missing or busy port. OPEN_PORT_FAILED reports the port name and paints lbCOM red.
+		On Error GoTo OPEN_PORT_FAILED
 		' SerialPort.Open throws on a port that is already open, so closing first lets this button
 		' be pressed repeatedly.
 		If fTopForm.commPort.IsOpen Then
@@ -97,7 +97,7 @@ END_OF_ROUTINE:
         End If
         Exit Sub
 		
-L5: 
+OPEN_PORT_FAILED: 
         On Error Resume Next
         MsgBox("Could not open COM port " & fTopForm.commPort.PortName)
         lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))

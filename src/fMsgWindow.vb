@@ -27,9 +27,9 @@ Friend Class fMsgWindow
 		End If
 		yn = MsgBox("Are you sure you want to delete message" & Str(Selected_Message) & "?", MsgBoxStyle.YesNoCancel, "Confirm Delete Message")
 		If yn <> MsgBoxResult.Yes Then Exit Sub
-		On Error GoTo err_Renamed
+		On Error GoTo ReadMessageFileError
 		FileOpen(1, My.Application.Info.DirectoryPath & "\KWP2000.MSG", OpenMode.Input)
-		On Error GoTo err2_Renamed
+		On Error GoTo WriteTempFileError
 		FileOpen(2, My.Application.Info.DirectoryPath & "\KWP2000.TMP", OpenMode.Output)
 		' Records are numbered from 1, the same numbering as Selected_Message and the list in
 		' Text1.
@@ -43,9 +43,9 @@ Friend Class fMsgWindow
 		Loop 
 		FileClose(2)
 		FileClose(1)
-		On Error GoTo err5_Renamed
+		On Error GoTo ReadTempFileError
 		FileOpen(1, My.Application.Info.DirectoryPath & "\KWP2000.TMP", OpenMode.Input)
-		On Error GoTo err6_Renamed
+		On Error GoTo WriteMessageFileError
 		FileOpen(2, My.Application.Info.DirectoryPath & "\KWP2000.MSG", OpenMode.Output)
 		Do Until EOF(1)
 			Input(1, msgtext)
@@ -67,30 +67,30 @@ Friend Class fMsgWindow
 		If Selected_Message >= Number_of_Messages Then Selected_Message = 0
 		fMsgWindow_Load(Me, New System.EventArgs())
 		Exit Sub
-err_Renamed: 
+ReadMessageFileError: 
 		MsgBox("Error reading from " & My.Application.Info.DirectoryPath & "\KWP2000.MSG!")
 		Exit Sub
-err2_Renamed: 
+WriteTempFileError: 
 		MsgBox("Error writing to " & My.Application.Info.DirectoryPath & "\KWP2000.TMP!")
-		On Error GoTo err3_Renamed
+		On Error GoTo CloseTempFile
 		FileClose(1)
-err3_Renamed: 
-		On Error GoTo err4_Renamed
+CloseTempFile: 
+		On Error GoTo TempFileClosed
 		FileClose(2)
-err4_Renamed: 
+TempFileClosed: 
 		On Error Resume Next
 		Exit Sub
-err5_Renamed: 
+ReadTempFileError: 
 		MsgBox("Error reading from " & My.Application.Info.DirectoryPath & "\KWP2000.TMP!")
 		Exit Sub
-err6_Renamed: 
+WriteMessageFileError: 
 		MsgBox("Error writing to " & My.Application.Info.DirectoryPath & "\KWP2000.MSG!")
-		On Error GoTo err7_Renamed
+		On Error GoTo CloseMessageFile
 		FileClose(1)
-err7_Renamed: 
-		On Error GoTo err8_Renamed
+CloseMessageFile: 
+		On Error GoTo MessageFileClosed
 		FileClose(2)
-err8_Renamed: 
+MessageFileClosed: 
 		On Error Resume Next
 	End Sub
 	
@@ -113,10 +113,10 @@ err8_Renamed:
 		Dim msgtext As String
 		
 		msgtext = ""
-		On Error GoTo err_Renamed
+		On Error GoTo CannotOpenKeyWordProtocol2000ListFile
 		FileOpen(1, My.Application.Info.DirectoryPath & "\KWP2000.MSG", OpenMode.Input)
-		On Error GoTo err2_Renamed
-		' This starts at 1 and is decremented once at err2_Renamed, so it ends as the record
+		On Error GoTo EndOfFileFound
+		' This starts at 1 and is decremented once at EndOfFileFound, so it ends as the record
 		' count: 3 records give 4, then 3. At the cap it reaches 1001 and ends at 1000.
 		Number_of_Messages = 1
 		Do Until EOF(1)
@@ -127,21 +127,21 @@ err8_Renamed:
 				Exit Do
 			End If
 		Loop 
-		' The normal path deliberately runs into err2_Renamed. A read error partway through also
+		' The normal path deliberately runs into EndOfFileFound. A read error partway through also
 		' lands there, so only the records read before it are counted.
-		GoTo err2_Renamed
-err_Renamed: 
+		GoTo EndOfFileFound
+CannotOpenKeyWordProtocol2000ListFile: 
 		On Error Resume Next
 		lMsgAvail.Text = "0"
 		Number_of_Messages = 0
 		Exit Sub
-err2_Renamed: 
+EndOfFileFound: 
 		On Error Resume Next
 		FileClose(1)
 		Text1.Text = ""
 		Number_of_Messages = Number_of_Messages - 1
 		lMsgAvail.Text = VB6.Format(Number_of_Messages, "#0")
-		On Error GoTo err3_Renamed
+		On Error GoTo OpenKeyWordProtocol2000ListFileError
 		FileOpen(1, My.Application.Info.DirectoryPath & "\KWP2000.MSG", OpenMode.Input)
 		For J_Msg = 1 To Number_of_Messages
 			Input(1, msgtext)
@@ -151,7 +151,7 @@ err2_Renamed:
 		On Error Resume Next
 		Text2.Text = VB6.Format(Selected_Message, "#0")
 		Exit Sub
-err3_Renamed: 
+OpenKeyWordProtocol2000ListFileError: 
 		MsgBox("Error reading " & My.Application.Info.DirectoryPath & "\KWP2000.MSG!")
 		FileClose(1)
 		Text2.Text = VB6.Format(Selected_Message, "#0")
@@ -188,12 +188,12 @@ err3_Renamed:
 		Dim J_Chr As Integer
 		Dim J_Msg As Short
 		
-		On Error GoTo err_Renamed
+		On Error GoTo sel_msg_error
 		If (Val(Text2.Text) < 1) Or (Val(Text2.Text) > Number_of_Messages) Then
 			If Text2.Text = "" Then
 				Selected_Message = 0
 			Else
-				GoTo err2_Renamed
+				GoTo sel_msg_out_of_range
 			End If
 		Else
 			GoTo make_sel_msg
@@ -203,7 +203,7 @@ err3_Renamed:
 bad_sel_msg: 
 		Text2.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
 		GoTo exit_routine
-err2_Renamed: 
+sel_msg_out_of_range: 
 		' Setting Text here raises TextChanged again with the value 1.
 		Text2.Text = "1"
 		Selected_Message = 1
@@ -247,7 +247,7 @@ make_selection:
 		Loop 
 		Text1.SelectionLength = J_Chr - Text1.SelectionStart
 		Exit Sub
-err_Renamed: 
+sel_msg_error: 
 		On Error Resume Next
 		Text2.Text = "1"
 		Selected_Message = 1

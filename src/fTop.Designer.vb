@@ -13,7 +13,7 @@ Option Explicit On
 		If Disposing Then
 			Static fTerm As Boolean
 			If Not fTerm Then
-				Form_Terminate_Renamed()
+				Form_Terminate()
 				fTerm = True
             End If
             If Not components Is Nothing Then

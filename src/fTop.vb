@@ -8,7 +8,7 @@ Partial Friend Class fTop
     Private TestSequenceByte As Integer = 0  ' track which byte is sent next in test sequence
     Private Sub bRun_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bRun.Click
         Dim Message As String = ""
-        On Error GoTo VBOBoo
+        On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
             Exit Sub
@@ -23,20 +23,20 @@ Partial Friend Class fTop
             Main.XmitMask = Main.XmitMask Or 4
         End If
         Exit Sub
-VBOBoo:
+ConnectionLostError:
         On Error Resume Next
         Message = "The port is not accessible at this time."
         Main.Add_Text(Message)
     End Sub
     Private Sub fTop_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-        On Error GoTo VBOBoo
+        On Error GoTo QuitProgram
         If Main.Logging Then
             Main.Logging = False
             FileClose(3)
         End If
-VBOBoo:
+QuitProgram:
         On Error Resume Next
-        ' Quit makes every DoEvents wait loop exit. ExitTimer then calls Form_Terminate_Renamed
+        ' Quit makes every DoEvents wait loop exit. ExitTimer then calls Form_Terminate
         ' 200 ms later, which ends the program.
         Main.Quit = True
         ExitTimer.Enabled = True
@@ -55,7 +55,7 @@ VBOBoo:
         Dim MsgRecNum As Short
         Dim length As Short
         Dim fStr As String
-        On Error GoTo VBOBoo
+        On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
             Exit Sub
@@ -83,9 +83,9 @@ VBOBoo:
             Exit Sub
         End If
         bBtn3.Enabled = False
-        On Error GoTo VBOBaaad
+        On Error GoTo OpenMessageFileError
         FileOpen(1, My.Application.Info.DirectoryPath & "\KWP2000.MSG", OpenMode.Input)
-        On Error GoTo VBOBarfy
+        On Error GoTo ReadMessageFileError
         For MsgRecNum = 1 To Main.Selected_Message
             Input(1, Main.sStr)
         Next MsgRecNum
@@ -115,20 +115,20 @@ VBOBoo:
         End If
         bBtn3.Enabled = True
         Exit Sub
-VBOBaaad:
+OpenMessageFileError:
         On Error Resume Next
         MsgBox("Error reading " & My.Application.Info.DirectoryPath & "\KWP2000.MSG!")
         FileClose(1)
         bBtn3.Enabled = True
         Exit Sub
-VBOBarfy:
+ReadMessageFileError:
         On Error Resume Next
         MsgBox("Undefined selected message!")
         FileClose(1)
         bBtn3.Enabled = True
         Exit Sub
 
-VBOBoo:
+ConnectionLostError:
         On Error Resume Next
         fStr = "The port is not accessible at this time."
         Main.Add_Text(fStr)
@@ -144,7 +144,7 @@ VBOBoo:
     End Sub
     Private Sub bBtn6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn6.Click
         Dim job As String
-        On Error GoTo VBOBoo
+        On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
             Exit Sub
@@ -197,7 +197,7 @@ VBOBoo:
         Main.TestRecvStarted = False
         Main.DSRwait = False
         Exit Sub
-VBOBoo:
+ConnectionLostError:
         On Error Resume Next
         job = "The port is not accessible at this time."
         Main.Add_Text(job)
@@ -205,7 +205,7 @@ VBOBoo:
     Private Sub bBtn7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn7.Click
         Dim job As String
         Dim start As Integer
-        On Error GoTo VBOBoo
+        On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
             Exit Sub
@@ -237,14 +237,14 @@ VBOBoo:
             Main.Add_Text(job)
         End If
         Exit Sub
-VBOBoo:
+ConnectionLostError:
         On Error Resume Next
         job = "The port is not accessible at this time."
         Main.Add_Text(job)
     End Sub
     Private Sub bBtn8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn8.Click
         Dim job As String
-        On Error GoTo VBOBoo
+        On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
             Exit Sub
@@ -262,14 +262,14 @@ VBOBoo:
         Main.XmitMask = Main.XmitMask Or 32
         Main.DSRwait = False
         Exit Sub
-VBOBoo:
+ConnectionLostError:
         On Error Resume Next
         job = "The port is not accessible at this time."
         Main.Add_Text(job)
     End Sub
     Private Sub bBtn9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn9.Click
         Dim job As String
-        On Error GoTo VBOBoo
+        On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
             Exit Sub
@@ -287,7 +287,7 @@ VBOBoo:
         Main.Get_Keyword(False)
         Main.DSRwait = False
         Exit Sub
-VBOBoo:
+ConnectionLostError:
         On Error Resume Next
         job = "The port is not accessible at this time."
         Main.Add_Text(job)
@@ -453,7 +453,7 @@ VBOBoo:
     ''' This can be reached from both Dispose and ExitTimer; End stops the process, so nothing after
     ''' the call runs. The log uses file number 3.
     ''' </summary>
-    Private Sub Form_Terminate_Renamed()
+    Private Sub Form_Terminate()
         Main.Quit = True
         If Main.Logging Then
             Main.Logging = False
@@ -462,7 +462,7 @@ VBOBoo:
         End
     End Sub
     Private Sub ExitTimer_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ExitTimer.Tick
-        Form_Terminate_Renamed()
+        Form_Terminate()
     End Sub
     Private Sub Timer2_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer2.Tick
         Dim RecvString As String
@@ -486,7 +486,7 @@ VBOBoo:
             Exit Sub
         End If
 
-        On Error GoTo VBOFail
+        On Error GoTo EndOfTick
         If Not commPort.IsOpen Then
             Exit Sub
         End If
@@ -787,7 +787,7 @@ SkipKilledKLine:
                 Main.ProcessInitMode(RecvString)
             End If
         End If
-VBOFail:
+EndOfTick:
         On Error Resume Next
         Main.in_Timer2 = False
     End Sub
@@ -798,7 +798,7 @@ VBOFail:
         If Main.Waiting Then
             Exit Sub
         End If
-        On Error GoTo VBOBoo
+        On Error GoTo PortError
         If Not commPort.IsOpen Then
             Exit Sub
         End If
@@ -900,7 +900,7 @@ VBOFail:
         ' own RUN-mode and timing checks.
         SendTesterPresent()
         Exit Sub
-VBOBoo:
+PortError:
         On Error Resume Next
         Cnt = 0
     End Sub
@@ -935,9 +935,9 @@ VBOBoo:
                 If Not commPort.IsOpen Then
                     Exit Sub
                 End If
-                On Error GoTo VBOBoo
+                On Error GoTo OpenMessageFileError
                 FileOpen(1, My.Application.Info.DirectoryPath & "\KWP2000.MSG", OpenMode.Input)
-                On Error GoTo VBOBaad
+                On Error GoTo ReadMessageFileError
                 ' Message N is the Nth field in KWP2000.MSG, so all earlier fields are read and
                 ' discarded to reach it.
                 For i2 = 1 To Main.Tester_Present_Message
@@ -958,15 +958,15 @@ VBOBoo:
                     commPort.Write(VB.Chr(Main.HexNum))
                 Next i3
                 Exit Sub
-VBOBaad:
+ReadMessageFileError:
                 On Error Resume Next
                 FileClose(1)
                 Exit Sub
-VBOBoo:
-                On Error GoTo VBOBarfy
+OpenMessageFileError:
+                On Error GoTo CloseMessageFileError
                 FileClose(1)
                 Exit Sub
-VBOBarfy:
+CloseMessageFileError:
                 On Error Resume Next
                 Exit Sub
 
@@ -1031,21 +1031,21 @@ VBOBarfy:
     End Sub
     Private Sub bStartLog_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bStartLog.Click
         If Not Main.Logging Then
-            On Error GoTo VBOBoo2
+            On Error GoTo DialogError
             Me.CDSave.Title = "Select Log File to Save As"
             If Me.CDSave.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
-            On Error GoTo VBOBoo
+            On Error GoTo OpenLogError
             Main.logfilesize = 0
             ' File number 3 is the log file for the whole session. logfilesize starts from zero
             ' for each new log.
             FileOpen(3, Me.CDSave.FileName, OpenMode.Output)
             Main.Logging = True
             Exit Sub
-VBOBoo:
+OpenLogError:
             On Error Resume Next
             MsgBox("Could not open " & Me.CDSave.FileName & " for writing!", MsgBoxStyle.Critical, "Error")
             Exit Sub
-VBOBoo2:
+DialogError:
             On Error Resume Next
             Exit Sub
         Else
@@ -1058,12 +1058,12 @@ VBOBoo2:
             MsgBox("Logging has not been started yet!", MsgBoxStyle.Exclamation, "Error")
             Exit Sub
         End If
-        On Error GoTo VBOBoo
+        On Error GoTo CloseLogError
         FileClose(3)
         Main.Logging = False
         MsgBox("Log file size " & VB6.Format(Main.logfilesize, "#0") & " saved to " & Me.CDSave.FileName, MsgBoxStyle.Information, "Log File Saved")
         Exit Sub
-VBOBoo:
+CloseLogError:
         On Error Resume Next
         MsgBox("Could not close " & Me.CDSave.FileName, MsgBoxStyle.Critical, "Error")
     End Sub
