@@ -70,13 +70,13 @@ LOOK_AGAIN:
 			
 			
 			fTopForm.commPort.DiscardInBuffer()
-            ' After the pause, DSR held still means RUN mode. Otherwise bits 1 and 2 of XmitMask
-            ' are set and the routine ends.
+            ' After the pause, DSR held still means RUN mode. Otherwise XMIT_STATUS and
+            ' XMIT_REVISION are set in XmitMask and the routine ends.
             If fTopForm.commPort.DsrHolding Then
                 GoTo RUN_MODE
             End If
-            XmitMask = XmitMask Or 2
-            XmitMask = XmitMask Or 1
+            XmitMask = XmitMask Or XMIT_REVISION
+            XmitMask = XmitMask Or XMIT_STATUS
             
             GoTo END_OF_ROUTINE
         End If
@@ -109,7 +109,7 @@ OPEN_PORT_FAILED:
 		' The timer is 100 ms only for the alternate method with slow init, and 2000 ms otherwise.
 		' Check1_CheckStateChanged applies the same rule, so keep the two in step.
 		If AlternateMethod And Not (FastInit) Then
-			fTop.Timer1.Interval = 100
+			fTop.Timer1.Interval = FAST_INTERVAL
 		Else
 			fTop.Timer1.Interval = 2000
 		End If
@@ -300,7 +300,7 @@ IN_GOOD:
 	Private Sub Check1_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Check1.CheckStateChanged
 		FastInit = CBool(Check1.CheckState)
 		If AlternateMethod And Not (FastInit) Then
-			fTop.Timer1.Interval = 100
+			fTop.Timer1.Interval = FAST_INTERVAL
 		Else
 			fTop.Timer1.Interval = 2000
 		End If

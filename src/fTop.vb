@@ -18,9 +18,9 @@ Partial Friend Class fTop
             Message = "Already in RUN mode!"
             Main.Add_Text(Message)
         Else
-            ' Bit 4 queues the RUN request "G"; Timer2 sends it on a later tick once no other
+            ' XMIT_RUN queues the RUN request "G"; Timer2 sends it on a later tick once no other
             ' command is waiting.
-            Main.XmitMask = Main.XmitMask Or 4
+            Main.XmitMask = Main.XmitMask Or Main.XMIT_RUN
         End If
         Exit Sub
 ConnectionLostError:
@@ -167,7 +167,7 @@ ConnectionLostError:
             job = "TX Pulse Init"
             Main.Add_Text(job)
             Main.FastInitArguments = VB.Chr(VB.Int(Main.PulseFastAmount / 256)) & VB.Chr(Main.PulseFastAmount And 255)
-            Main.XmitMask = Main.XmitMask Or 2048
+            Main.XmitMask = Main.XmitMask Or Main.XMIT_PULSE_INIT
         Else
             ' The init letter depends on addressing and method: F or P for functional or physical,
             ' lower case for the alternate method. Timer2 prefixes it with "F" for fast init or
@@ -187,10 +187,10 @@ ConnectionLostError:
             End If
             If Main.FastInit Then
                 Main.FastInitArguments = job & VB.Chr(Main.Source_Address) & VB.Chr(Main.Target_Address)
-                Main.XmitMask = Main.XmitMask Or 8
+                Main.XmitMask = Main.XmitMask Or Main.XMIT_FAST_INIT
             Else
                 Main.SlowInitArguments = job & VB.Chr(Main.Source_Address) & VB.Chr(Main.Target_Address)
-                Main.XmitMask = Main.XmitMask Or 16
+                Main.XmitMask = Main.XmitMask Or Main.XMIT_SLOW_INIT
             End If
         End If
         bBtn6.Enabled = True
@@ -259,7 +259,7 @@ ConnectionLostError:
             Loop
         End If
         Main.RunMode = False
-        Main.XmitMask = Main.XmitMask Or 32
+        Main.XmitMask = Main.XmitMask Or Main.XMIT_CLEAR
         Main.DSRwait = False
         Exit Sub
 ConnectionLostError:
@@ -423,7 +423,7 @@ ConnectionLostError:
         ' Alternate slow init polls every 100 ms, which lets the 1-tick keep-alive rule take
         ' effect. Otherwise Timer1 runs every 2 s.
         If Main.AlternateMethod And Not Main.FastInit Then
-            Timer1.Interval = 100
+            Timer1.Interval = Main.FAST_INTERVAL
         Else
             Timer1.Interval = 2000
         End If
@@ -521,37 +521,37 @@ ConnectionLostError:
         ' out.
         If Main.Waiting = False And Main.XmitMask <> 0 Then
             Main.Waiting = True
-            If Main.XmitMask And 1 Then
+            If Main.XmitMask And Main.XMIT_STATUS Then
                 Main.ResponseWaitTime = 25
                 Main.RecvExpectedLen = 1
-                Main.RecvExpected = 1
-                Main.XmitMask = Main.XmitMask And (Not 1)
+                Main.RecvExpected = Main.XMIT_STATUS
+                Main.XmitMask = Main.XmitMask And (Not Main.XMIT_STATUS)
                 job = "TX: Requesting Status"
                 Main.Add_Text(job)
                 job = "?"
                 Main.Send_Message(job)
             Else
-                If Main.XmitMask And 2 Then
+                If Main.XmitMask And Main.XMIT_REVISION Then
                     job = "TX: Requesting Revision"
                     Main.Add_Text(job)
                     Main.ResponseWaitTime = 25
                     Main.RecvExpectedLen = 1
-                    Main.RecvExpected = 2
-                    Main.XmitMask = Main.XmitMask And (Not 2)
+                    Main.RecvExpected = Main.XMIT_REVISION
+                    Main.XmitMask = Main.XmitMask And (Not Main.XMIT_REVISION)
                     job = "R"
                     Main.Send_Message(job)
                 Else
-                    If Main.XmitMask And 4 Then
+                    If Main.XmitMask And Main.XMIT_RUN Then
                         job = "TX: Requesting RUN Mode"
                         Main.Add_Text(job)
                         Main.ResponseWaitTime = 105
                         Main.RecvExpectedLen = 1
-                        Main.RecvExpected = 4
-                        Main.XmitMask = Main.XmitMask And (Not 4)
+                        Main.RecvExpected = Main.XMIT_RUN
+                        Main.XmitMask = Main.XmitMask And (Not Main.XMIT_RUN)
                         job = "G"
                         Main.Send_Message(job)
                     Else
-                        If Main.XmitMask And 8 Then
+                        If Main.XmitMask And Main.XMIT_FAST_INIT Then
                             job = "TX: Fast Init"
                             Main.Add_Text(job)
                             ' The fast init timeout grows with the interbyte delay. With
@@ -559,22 +559,22 @@ ConnectionLostError:
                             ' any conversion by the field's type.
                             Main.ResponseWaitTime = ((15 + (Main.InterByteDelay / 10)) * 3)
                             Main.RecvExpectedLen = 1
-                            Main.RecvExpected = 8
-                            Main.XmitMask = Main.XmitMask And (Not 8)
+                            Main.RecvExpected = Main.XMIT_FAST_INIT
+                            Main.XmitMask = Main.XmitMask And (Not Main.XMIT_FAST_INIT)
                             job = "F" & Main.FastInitArguments
                             Main.Send_Message(job)
                         Else
-                            If Main.XmitMask And 16 Then
+                            If Main.XmitMask And Main.XMIT_SLOW_INIT Then
                                 job = "TX: Slow Init"
                                 Main.Add_Text(job)
                                 Main.ResponseWaitTime = 100
                                 Main.RecvExpectedLen = 1
-                                Main.RecvExpected = 16
-                                Main.XmitMask = Main.XmitMask And (Not 16)
+                                Main.RecvExpected = Main.XMIT_SLOW_INIT
+                                Main.XmitMask = Main.XmitMask And (Not Main.XMIT_SLOW_INIT)
                                 job = "5" & Main.SlowInitArguments
                                 Main.Send_Message(job)
                             Else
-                                If Main.XmitMask And 32 Then
+                                If Main.XmitMask And Main.XMIT_CLEAR Then
                                     If Not Main.InvisibleClear Then
                                         job = "TX: Clear Buffers"
                                         Main.Add_Text(job)
@@ -585,70 +585,70 @@ ConnectionLostError:
                                         Main.ResponseWaitTime = 250
                                     End If
                                     Main.RecvExpectedLen = 1
-                                    Main.RecvExpected = 32
-                                    Main.XmitMask = Main.XmitMask And (Not 32)
+                                    Main.RecvExpected = Main.XMIT_CLEAR
+                                    Main.XmitMask = Main.XmitMask And (Not Main.XMIT_CLEAR)
                                     job = "X"
                                     Main.Send_Message(job)
                                 Else
-                                    If Main.XmitMask And 64 Then
+                                    If Main.XmitMask And Main.XMIT_KEYWORD Then
                                         job = "TX: Request Keyword"
                                         Main.Add_Text(job)
                                         Main.ResponseWaitTime = 25
                                         Main.RecvExpectedLen = 2
-                                        Main.RecvExpected = 64
-                                        Main.XmitMask = Main.XmitMask And (Not 64)
+                                        Main.RecvExpected = Main.XMIT_KEYWORD
+                                        Main.XmitMask = Main.XmitMask And (Not Main.XMIT_KEYWORD)
                                         job = "K"
                                         Main.Send_Message(job)
                                     Else
-                                        If Main.XmitMask And 128 Then
+                                        If Main.XmitMask And Main.XMIT_BAUD Then
                                             job = "TX: Set Baud Rate"
                                             Main.Add_Text(job)
                                             Main.ResponseWaitTime = 25
                                             Main.RecvExpectedLen = 1
-                                            Main.RecvExpected = 128
-                                            Main.XmitMask = Main.XmitMask And (Not 128)
+                                            Main.RecvExpected = Main.XMIT_BAUD
+                                            Main.XmitMask = Main.XmitMask And (Not Main.XMIT_BAUD)
                                             job = "B" & Main.BaudArguments
                                             Main.Send_Message(job)
                                         Else
-                                            If Main.XmitMask And 256 Then
+                                            If Main.XmitMask And Main.XMIT_INTERBYTE Then
                                                 job = "TX: Set Interbyte Delay"
                                                 Main.Add_Text(job)
                                                 Main.ResponseWaitTime = 25
                                                 Main.RecvExpectedLen = 1
-                                                Main.RecvExpected = 256
-                                                Main.XmitMask = Main.XmitMask And (Not 256)
+                                                Main.RecvExpected = Main.XMIT_INTERBYTE
+                                                Main.XmitMask = Main.XmitMask And (Not Main.XMIT_INTERBYTE)
                                                 job = "I" & Main.InterbyteArguments
                                                 Main.Send_Message(job)
                                             Else
-                                                If Main.XmitMask And 512 Then
+                                                If Main.XmitMask And Main.XMIT_VOLTAGE Then
                                                     job = "TX: Set Voltage Selection"
                                                     Main.Add_Text(job)
                                                     Main.ResponseWaitTime = 25
                                                     Main.RecvExpectedLen = 1
-                                                    Main.RecvExpected = 512
-                                                    Main.XmitMask = Main.XmitMask And (Not 512)
+                                                    Main.RecvExpected = Main.XMIT_VOLTAGE
+                                                    Main.XmitMask = Main.XmitMask And (Not Main.XMIT_VOLTAGE)
                                                     job = "V" & Main.VoltageArguments
                                                     Main.Send_Message(job)
                                                 Else
-                                                    If Main.XmitMask And 1024 Then
+                                                    If Main.XmitMask And Main.XMIT_SYSTEM_ID Then
                                                         job = "TX: Request System ID"
                                                         Main.Add_Text(job)
                                                         Main.ResponseWaitTime = 25
                                                         Main.RecvExpectedLen = 2
-                                                        Main.RecvExpected = 1024
-                                                        Main.XmitMask = Main.XmitMask And (Not 1024)
+                                                        Main.RecvExpected = Main.XMIT_SYSTEM_ID
+                                                        Main.XmitMask = Main.XmitMask And (Not Main.XMIT_SYSTEM_ID)
                                                         job = "Z"
                                                         Main.Send_Message(job)
                                                     Else
-                                                        If Main.XmitMask And 2048 Then
+                                                        If Main.XmitMask And Main.XMIT_PULSE_INIT Then
                                                             job = "TX: Pulse Init"
                                                             Main.Add_Text(job)
                                                             ' With the load-time PulseFastAmount of 1, this is
                                                             ' 15 + 0.01 ticks.
                                                             Main.ResponseWaitTime = 15 + (Main.PulseFastAmount / 100)
                                                             Main.RecvExpectedLen = 1
-                                                            Main.RecvExpected = 2048
-                                                            Main.XmitMask = Main.XmitMask And (Not 2048)
+                                                            Main.RecvExpected = Main.XMIT_PULSE_INIT
+                                                            Main.XmitMask = Main.XmitMask And (Not Main.XMIT_PULSE_INIT)
                                                             job = "f" & Main.FastInitArguments
                                                             Main.Send_Message(job)
                                                         Else
@@ -805,12 +805,12 @@ EndOfTick:
         If Not commPort.CtsHolding Then
             Exit Sub
         End If
-        ' A pending query queues both bits 2 and 1. Timer2 takes the lowest bit first, so status
-        ' "?" goes out before revision "R".
+        ' A pending query queues both XMIT_REVISION and XMIT_STATUS. Timer2 takes the lowest bit
+        ' first, so status "?" goes out before revision "R".
         If Main.RunMode = False And Main.SendQuery And commPort.IsOpen Then
             Main.SendQuery = False
-            Main.XmitMask = Main.XmitMask Or 2
-            Main.XmitMask = Main.XmitMask Or 1
+            Main.XmitMask = Main.XmitMask Or Main.XMIT_REVISION
+            Main.XmitMask = Main.XmitMask Or Main.XMIT_STATUS
         End If
         If Main.RunMode Then
             If Not commPort.DsrHolding Then
@@ -844,7 +844,7 @@ EndOfTick:
                     Exit Sub
                 End If
                 Main.BaudArguments = job
-                Main.XmitMask = Main.XmitMask Or 128
+                Main.XmitMask = Main.XmitMask Or Main.XMIT_BAUD
             End If
         End If
         If Not commPort.CtsHolding Then
@@ -863,7 +863,7 @@ EndOfTick:
                 Exit Sub
             End If
             Main.InterbyteArguments = job
-            Main.XmitMask = Main.XmitMask Or 256
+            Main.XmitMask = Main.XmitMask Or Main.XMIT_INTERBYTE
         End If
         If Main.Quit Then Exit Sub
         If Not commPort.CtsHolding Then
@@ -890,7 +890,7 @@ EndOfTick:
                 Exit Sub
             End If
             Main.VoltageArguments = job
-            Main.XmitMask = Main.XmitMask Or 512
+            Main.XmitMask = Main.XmitMask Or Main.XMIT_VOLTAGE
         End If
         If Main.Quit Then Exit Sub
         If Not commPort.CtsHolding Then
