@@ -231,30 +231,29 @@ tExit:
 				ErrorCode = RecvByte
 				If ErrorCode = Asc("O") Then
 					Waiting = True
-					' DtrEnable = 1 converts to True under Option Strict Off. Run mode begins only
-					' once the box answers with DSR. Input received before that point is discarded
-					' so it is not parsed as a reply.
-					fTopForm.commPort.DtrEnable = 1   ' Clear the K-Line to ready for run mode
+					' Run mode begins only once the box answers with DSR. Input received before that
+					' point is discarded so it is not parsed as a reply.
+					fTopForm.commPort.DtrEnable = True   ' Clear the K-Line to ready for run mode
 					If TestMode Then fTopForm.bBtn5.Enabled = True
 					DSRwait = True
 					Do Until (fTopForm.commPort.DsrHolding Or Quit)
 						System.Windows.Forms.Application.DoEvents()
 					Loop 
 					fTopForm.commPort.DiscardInBuffer()
-					TestRecvStarted = 0
+					TestRecvStarted = False
 					Waiting = False
 					RunMode = True
 					Add_Text("Run mode entered")
 				Else
 					DisplayErrorCode()
-					fTopForm.commPort.DtrEnable = 0 'Unclear the K-Line
+					fTopForm.commPort.DtrEnable = False 'Unclear the K-Line
 				End If
 			Case XMIT_FAST_INIT
 				'Fast Init Complete
 				ErrorCode = RecvByte
 				If ErrorCode = Asc("O") Then
 					Add_Text("Fast initialized.")
-					Get_Keyword((True))
+					Get_Keyword(True)
 				Else
 					DisplayErrorCode()
 				End If
@@ -264,13 +263,13 @@ tExit:
 				ErrorCode = RecvByte
 				If ErrorCode = Asc("O") Then
 					If AlternateMethod Then
-						My.Forms.fTop.commPort.DtrEnable = 1
+						My.Forms.fTop.commPort.DtrEnable = True
 						My.Forms.fTop.commPort.Handshake = System.IO.Ports.Handshake.RequestToSend
 						RunMode = True
 						Add_Text("Slow initialized.")
 					Else
 						Add_Text("Slow initialized.")
-						Get_Keyword((True))
+						Get_Keyword(True)
 					End If
 				Else
 					DisplayErrorCode()
@@ -300,12 +299,12 @@ tExit:
 					Add_Text("Initialized with Keyword " & Hex(KeyWord) & "H")
 					'Go to RUN mode
 					Add_Text("Going to RUN Mode...")
-					fTopForm.commPort.DtrEnable = 1   ' Clear the K-Line to ready for run mode
+					fTopForm.commPort.DtrEnable = True   ' Clear the K-Line to ready for run mode
 					DSRwait = True
 					Do Until (fTopForm.commPort.DsrHolding Or Quit)
 						System.Windows.Forms.Application.DoEvents()
 					Loop 
-					TestRecvStarted = 0
+					TestRecvStarted = False
 					Waiting = False
 					RunMode = True
 					Add_Text("Run mode entered")
@@ -364,7 +363,7 @@ tExit:
 				ErrorCode = RecvByte
 				If ErrorCode = Asc("O") Then
 					Add_Text("Pulse initialized.")
-					My.Forms.fTop.commPort.DtrEnable = 1   ' Clear the K-Line to ready for run mode
+					My.Forms.fTop.commPort.DtrEnable = True   ' Clear the K-Line to ready for run mode
 					My.Forms.fTop.commPort.Handshake = System.IO.Ports.Handshake.RequestToSend
 					RunMode = True
 				Else

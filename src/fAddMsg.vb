@@ -205,7 +205,7 @@ ReadMessageFileError:
 			GoTo WrongNum
 		End If
 		
-		tMsgData(Index).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+		tMsgData(Index).BackColor = Color.White
 		' Pads Message with "0", "0", " " groups until the slot for byte MsgIndex + Index exists.
 		' For example, MsgIndex 0 and Index 2 grow "" to "00 00 00 " (9 chars).
 		Do While Len(Message) < (MsgIndex + Index) * 3 + 3
@@ -242,7 +242,7 @@ ReadMessageFileError:
 		
 		Exit Sub
 WrongNum: 
-		tMsgData(Index).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+		tMsgData(Index).BackColor = Color.Red
 		Valid = False
 		
 	End Sub
@@ -266,7 +266,7 @@ WrongNum:
 			' Backspace or Delete in an empty box cuts Message off at this byte and clears every
 			' box to its right.
 			If tMsgData(Index).Text = "" Then
-				tMsgData(Index).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+				tMsgData(Index).BackColor = Color.White
 				If MsgIndex + Index > 0 Then
 					Message = Microsoft.VisualBasic.Left(Message, (MsgIndex + Index) * 3)
 				Else
@@ -275,7 +275,7 @@ WrongNum:
 				Do While Index < 9
 					Index = Index + 1
 					tMsgData(Index).Text = ""
-					tMsgData(Index).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+					tMsgData(Index).BackColor = Color.White
 				Loop 
 			Else
 				' Drops the last character and writes the rest back into this byte's slot, left-padded
@@ -356,7 +356,7 @@ WrongNum:
 			End If
 			J = J + 1
 			tMsgData(I - (MsgIndex + 1)).Text = Mid(Message, J - 2, 2)
-			tMsgData(I - (MsgIndex + 1)).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+			tMsgData(I - (MsgIndex + 1)).BackColor = Color.White
 			If Len(Message) < J Then
 				I = I + 1 : Exit For
 			End If
@@ -366,7 +366,7 @@ WrongNum:
 			
 WrongNum: 
 			Valid = False
-			tMsgData(I - (MsgIndex + 1)).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+			tMsgData(I - (MsgIndex + 1)).BackColor = Color.Red
 			tMsgData(I - (MsgIndex + 1)).Text = ""
 			
 NextNum: 
@@ -374,7 +374,7 @@ NextNum:
 		Valid = True
         While (I <= MsgIndex + 10)
             tMsgData(I - (MsgIndex + 1)).Text = ""
-            tMsgData(I - (MsgIndex + 1)).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+            tMsgData(I - (MsgIndex + 1)).BackColor = Color.White
             I = I + 1
         End While
 		InFillData = False
@@ -385,10 +385,9 @@ NextNum:
     ''' Redraws only when the scroll ends, not on every intermediate move.
     ''' </summary>
     Private Sub HScroll1_Scroll(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ScrollEventArgs) Handles HScroll1.Scroll
-        Dim NewScrollValue = eventArgs.NewValue
         Select Case eventArgs.Type
             Case System.Windows.Forms.ScrollEventType.EndScroll
-                HScroll1_Change(NewScrollValue)
+                HScroll1_Change(eventArgs.NewValue)
         End Select
     End Sub
 End Class

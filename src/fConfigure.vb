@@ -9,8 +9,6 @@ Friend Class fConfigure
 	
 	Private Sub bEnable_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bEnable.Click
 		
-		Dim sStr2 As String
-		sStr2 = ""
 		' Any error up to END_OF_ROUTINE jumps to OPEN_PORT_FAILED. That includes Open failing on a
 		' missing or busy port. OPEN_PORT_FAILED reports the port name and paints lbCOM red.
 		On Error GoTo OPEN_PORT_FAILED
@@ -30,7 +28,7 @@ Friend Class fConfigure
 		
 		fTopForm.commPort.Open()
 
-		lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+		lbCOM.BackColor = Color.White
 		fTopForm.commPort.DiscardInBuffer()
 		' DSR already held means the box is treated as being in RUN mode, so the code goes
 		' straight to RUN_MODE. Otherwise DTR is dropped and CTS must appear before the box counts
@@ -54,8 +52,7 @@ Friend Class fConfigure
 					System.Windows.Forms.Application.DoEvents()
 				Loop 
 				
-				sStr2 = "ISO-14230 Box is not connected!"
-				Add_Text(sStr2)
+				Add_Text("ISO-14230 Box is not connected!")
 				SendQuery = False
 				
 				GoTo END_OF_ROUTINE
@@ -82,8 +79,7 @@ LOOK_AGAIN:
         End If
         
 RUN_MODE: 
-        sStr2 = "ISO-14230 Box is Already in RUN Mode!"
-        Add_Text(sStr2)
+        Add_Text("ISO-14230 Box is Already in RUN Mode!")
         RunMode = True
         fTopForm.commPort.DtrEnable = True
         
@@ -91,16 +87,16 @@ END_OF_ROUTINE:
         ' From here errors are ignored. lbCOM ends white if the port is open and red if not.
         On Error Resume Next
         If fTopForm.commPort.IsOpen() Then
-            lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+            lbCOM.BackColor = Color.White
         Else
-            lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+            lbCOM.BackColor = Color.Red
         End If
         Exit Sub
 		
 OPEN_PORT_FAILED: 
         On Error Resume Next
         MsgBox("Could not open COM port " & fTopForm.commPort.PortName)
-        lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+        lbCOM.BackColor = Color.Red
 
     End Sub
 	
@@ -178,9 +174,9 @@ OPEN_PORT_FAILED:
 		' JustGotIn stops lbCOM_SelectedIndexChanged from closing and renaming the port while the
 		' list is filled.
 		JustGotIn = True
-		Combo1.Items.Add((("Detect")))
-		Combo1.Items.Add((("12V")))
-		Combo1.Items.Add((("24V")))
+		Combo1.Items.Add("Detect")
+		Combo1.Items.Add("12V")
+		Combo1.Items.Add("24V")
 		' Values outside 1..3 fall back to Detect.
 		If Voltage_Selection >= 1 And Voltage_Selection <= 3 Then
 			If Voltage_Selection = 1 Then
@@ -259,7 +255,7 @@ OPEN_PORT_FAILED:
 				
 				i = i + 1
 				'UPGRADE_WARNING: Couldn't resolve default property of object Format$(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-				lbCOM.Items.Add((("COM" & Microsoft.VisualBasic.Compatibility.VB6.Format(j, "#0"))))
+				lbCOM.Items.Add("COM" & Microsoft.VisualBasic.Compatibility.VB6.Format(j, "#0"))
 				' For "COM12", Mid from character 4 gives "12" and Val gives 12.
 				If j = Val(Mid(fTopForm.commPort.PortName, 4)) Then
 					lbCOM.SelectedIndex = i - 1
@@ -280,16 +276,16 @@ OPEN_PORT_FAILED:
             'UPGRADE_WARNING: Couldn't resolve default property of object lbCOM.List(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             fTopForm.commPort.PortName = lbCOM.Items(lbCOM.SelectedIndex)
             On Error Resume Next
-            lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+            lbCOM.BackColor = Color.Red
         End If
         GoTo IN_GOOD
 CHANGE_BAD: 
         On Error Resume Next
-        lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+        lbCOM.BackColor = Color.Red
         If fTopForm.commPort.IsOpen() Then
-            lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+            lbCOM.BackColor = Color.White
         Else
-            lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+            lbCOM.BackColor = Color.Red
         End If
 IN_GOOD: 
         JustGotIn = False
@@ -318,9 +314,9 @@ IN_GOOD:
 		' yields 0 for non-numeric text. Rejected text leaves BaudRate and the saved data
 		' unchanged.
 		If Temp < 1000 Or Temp > 10417 Then
-			tBaud.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+			tBaud.BackColor = Color.Red
 		Else
-			tBaud.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+			tBaud.BackColor = Color.White
 			
 			BaudRate = Temp
 			BaudRateChanged = True
@@ -337,9 +333,9 @@ IN_GOOD:
 		Temp = Val(tInter.Text)
 		' Accepted P4 values are 0..51. Out-of-range text leaves InterByteDelay unchanged.
 		If Temp < 0 Or Temp > 51 Then
-			tInter.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+			tInter.BackColor = Color.Red
 		Else
-			tInter.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+			tInter.BackColor = Color.White
 			
 			InterByteDelay = Temp
 			InterByteChanged = True
@@ -383,13 +379,13 @@ IN_GOOD:
             End If
         Next i
 
-        tSourceAddr.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+        tSourceAddr.BackColor = Color.White
         If Loaded Then
             SaveData()
         End If
         Exit Sub
 TOO_SMALL_OR_BIG:
-        tSourceAddr.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+        tSourceAddr.BackColor = Color.Red
     End Sub
 	
 	Private Sub tTargetAddr_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tTargetAddr.TextChanged
@@ -426,13 +422,13 @@ TOO_SMALL_OR_BIG:
             End If
         Next i
 
-        tTargetAddr.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+        tTargetAddr.BackColor = Color.White
         If Loaded Then
             SaveData()
         End If
         Exit Sub
 TOO_SMALL_OR_BIG:
-        tTargetAddr.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+        tTargetAddr.BackColor = Color.Red
     End Sub
 
     Private Sub Check5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check5.CheckedChanged
@@ -459,14 +455,14 @@ TOO_SMALL_OR_BIG:
         'UPGRADE_WARNING: Couldn't resolve default property of object fConfigure.lbCOM.List(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         fTopForm.commPort.PortName = lbCOM.Items(lbCOM.SelectedIndex)
         ' Red because the port is now closed until Enable COM reopens it.
-        lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+        lbCOM.BackColor = Color.Red
         If Loaded Then
             SaveData()
         End If
         Exit Sub
 CHANGE_BAD:
         On Error Resume Next
-        lbCOM.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+        lbCOM.BackColor = Color.Red
 
     End Sub
 
@@ -474,7 +470,7 @@ CHANGE_BAD:
         On Error GoTo CHANGE_BAD
         ' Non-numeric text gives 0 and is accepted. A value beyond the Integer range makes CInt
         ' raise an overflow, which lands in CHANGE_BAD and leaves PulseFastAmount unchanged.
-        PulseFastAmount = CInt(Val((tPulseAmount.Text)))
+        PulseFastAmount = CInt(Val(tPulseAmount.Text))
         tPulseAmount.BackColor = Color.White
         If Loaded Then
             SaveData()

@@ -201,7 +201,7 @@ OpenKeyWordProtocol2000ListFileError:
 ' This is reached for an empty box, which clears the selection to 0, and for a number past the end
 ' of Text1.
 bad_sel_msg: 
-		Text2.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+		Text2.BackColor = Color.Red
 		GoTo exit_routine
 sel_msg_out_of_range: 
 		' Setting Text here raises TextChanged again with the value 1.
@@ -218,7 +218,7 @@ make_sel_msg:
 		' so "2.6" selects 3.
 		Selected_Message = System.Math.Round(Val(Text2.Text))
 make_selection: 
-		Text2.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+		Text2.BackColor = Color.White
 		J_Chr = 0
 		J_Msg = 1
 		
@@ -251,7 +251,7 @@ sel_msg_error:
 		On Error Resume Next
 		Text2.Text = "1"
 		Selected_Message = 1
-		Text2.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+		Text2.BackColor = Color.White
 		Exit Sub
 	End Sub
 End Class

@@ -104,7 +104,7 @@ OpenKeyWordProtocol2000ListFileError:
 		End If
 		
 CharacterWasNotFoundError: 
-		Text2.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 0, 0))
+		Text2.BackColor = Color.Red
 		On Error Resume Next
 		Exit Sub
 		
@@ -121,7 +121,7 @@ Text2Value_is_ok:
 		
 Continue_Processing: 
 		
-		Text2.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+		Text2.BackColor = Color.White
 		
 		Count = 0
 		Current_Character = 1
@@ -155,6 +155,6 @@ Text1Error:
 		On Error Resume Next
 		Text2.Text = "1"
 		Tester_Present_Message = 1
-		Text2.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(255, 255, 255))
+		Text2.BackColor = Color.White
 	End Sub
 End Class

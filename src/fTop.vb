@@ -7,7 +7,6 @@ Partial Friend Class fTop
     Inherits System.Windows.Forms.Form
     Private TestSequenceByte As Integer = 0  ' track which byte is sent next in test sequence
     Private Sub bRun_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bRun.Click
-        Dim Message As String = ""
         On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
@@ -15,8 +14,7 @@ Partial Friend Class fTop
         End If
         On Error Resume Next
         If Main.RunMode Then
-            Message = "Already in RUN mode!"
-            Main.Add_Text(Message)
+            Main.Add_Text("Already in RUN mode!")
         Else
             ' XMIT_RUN queues the RUN request "G"; Timer2 sends it on a later tick once no other
             ' command is waiting.
@@ -25,8 +23,7 @@ Partial Friend Class fTop
         Exit Sub
 ConnectionLostError:
         On Error Resume Next
-        Message = "The port is not accessible at this time."
-        Main.Add_Text(Message)
+        Main.Add_Text("The port is not accessible at this time.")
     End Sub
     Private Sub fTop_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         On Error GoTo QuitProgram
@@ -53,8 +50,6 @@ QuitProgram:
     End Sub
     Private Sub bBtn3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn3.Click
         Dim MsgRecNum As Short
-        Dim length As Short
-        Dim fStr As String
         On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
@@ -94,10 +89,7 @@ QuitProgram:
         If Not Main.RunMode Then
             MsgBox("Need to enter RUN mode first.")
         Else
-            fStr = "TX: " & Main.sStr
-            Main.Add_Text(fStr)
-            length = 0
-            fStr = ""
+            Main.Add_Text("TX: " & Main.sStr)
             ' Each byte is written only once CTS is up. The loop then waits until the port has
             ' drained it, or until CTS drops. Quit ends both waits.
             For MsgRecNum = 1 To Len(Main.sStr) Step 3
@@ -130,8 +122,7 @@ ReadMessageFileError:
 
 ConnectionLostError:
         On Error Resume Next
-        fStr = "The port is not accessible at this time."
-        Main.Add_Text(fStr)
+        Main.Add_Text("The port is not accessible at this time.")
         bBtn3.Enabled = True
     End Sub
     Private Sub bBtn4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn4.Click
@@ -155,8 +146,7 @@ ConnectionLostError:
         commPort.DtrEnable = False
         Main.DSRwait = True
         If commPort.DsrHolding Then
-            job = "Exiting RUN mode to send init..."
-            Main.Add_Text(job)
+            Main.Add_Text("Exiting RUN mode to send init...")
             Do While commPort.DsrHolding And Not Main.Quit
                 System.Windows.Forms.Application.DoEvents()
             Loop
@@ -164,8 +154,7 @@ ConnectionLostError:
         Main.RunMode = False
         'did I want to fast init?
         If Main.PulseFast = True Then
-            job = "TX Pulse Init"
-            Main.Add_Text(job)
+            Main.Add_Text("TX Pulse Init")
             Main.FastInitArguments = VB.Chr(VB.Int(Main.PulseFastAmount / 256)) & VB.Chr(Main.PulseFastAmount And 255)
             Main.XmitMask = Main.XmitMask Or Main.XMIT_PULSE_INIT
         Else
@@ -199,11 +188,9 @@ ConnectionLostError:
         Exit Sub
 ConnectionLostError:
         On Error Resume Next
-        job = "The port is not accessible at this time."
-        Main.Add_Text(job)
+        Main.Add_Text("The port is not accessible at this time.")
     End Sub
     Private Sub bBtn7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn7.Click
-        Dim job As String
         Dim start As Integer
         On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
@@ -213,8 +200,7 @@ ConnectionLostError:
         commPort.DtrEnable = False
         Main.DSRwait = True
         If commPort.DsrHolding Then
-            job = "Exiting RUN mode to query status..."
-            Main.Add_Text(job)
+            Main.Add_Text("Exiting RUN mode to query status...")
             start = Main.HundredMsec
             ' The wait for DSR to drop is limited to 50 ticks (about 5 s). It also ends if
             ' HundredMsec wraps, because the difference then goes negative.
@@ -225,25 +211,20 @@ ConnectionLostError:
         ' A status query is only queued if the box really left RUN mode. Otherwise the failure is
         ' reported and DSRwait stays set.
         If Not commPort.DsrHolding Then
-            If Main.RunMode = Main.RunMode Then
-                Main.RunMode = False
-                If Not Main.Quit Then
-                    Main.SendQuery = True
-                End If
+            Main.RunMode = False
+            If Not Main.Quit Then
+                Main.SendQuery = True
             End If
             Main.DSRwait = False
         Else
-            job = "Failed to exit RUN mode."
-            Main.Add_Text(job)
+            Main.Add_Text("Failed to exit RUN mode.")
         End If
         Exit Sub
 ConnectionLostError:
         On Error Resume Next
-        job = "The port is not accessible at this time."
-        Main.Add_Text(job)
+        Main.Add_Text("The port is not accessible at this time.")
     End Sub
     Private Sub bBtn8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn8.Click
-        Dim job As String
         On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
@@ -252,8 +233,7 @@ ConnectionLostError:
         commPort.DtrEnable = False
         Main.DSRwait = True
         If commPort.DsrHolding Then
-            job = "Exiting RUN mode to clear buffers..."
-            Main.Add_Text(job)
+            Main.Add_Text("Exiting RUN mode to clear buffers...")
             Do While commPort.DsrHolding And Not Main.Quit
                 System.Windows.Forms.Application.DoEvents()
             Loop
@@ -264,11 +244,9 @@ ConnectionLostError:
         Exit Sub
 ConnectionLostError:
         On Error Resume Next
-        job = "The port is not accessible at this time."
-        Main.Add_Text(job)
+        Main.Add_Text("The port is not accessible at this time.")
     End Sub
     Private Sub bBtn9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn9.Click
-        Dim job As String
         On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
@@ -277,8 +255,7 @@ ConnectionLostError:
         commPort.DtrEnable = False
         Main.DSRwait = True
         If commPort.DsrHolding Then
-            job = "Exiting RUN mode to query keyword..."
-            Main.Add_Text(job)
+            Main.Add_Text("Exiting RUN mode to query keyword...")
             Do While commPort.DsrHolding And Not Main.Quit
                 System.Windows.Forms.Application.DoEvents()
             Loop
@@ -289,8 +266,7 @@ ConnectionLostError:
         Exit Sub
 ConnectionLostError:
         On Error Resume Next
-        job = "The port is not accessible at this time."
-        Main.Add_Text(job)
+        Main.Add_Text("The port is not accessible at this time.")
     End Sub
     Private Sub fTop_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim port As Short
@@ -470,7 +446,6 @@ ConnectionLostError:
         Dim RecvBuffer(1024) As Byte
         Dim message As String
         Dim HexString As String
-        Dim job As String
         Dim j As Short
         If Main.HundredMsec < 32767 Then
             Main.HundredMsec = Main.HundredMsec + 1
@@ -506,11 +481,9 @@ ConnectionLostError:
                 ' full 256-byte cycle.
                 TestSequenceByte = TestSequenceByte + 1
                 TestSequenceByte = TestSequenceByte And 255
-                message = VB.Chr(TestSequenceByte)
-                Main.fTopForm.commPort.Write(message)
+                Main.fTopForm.commPort.Write(VB.Chr(TestSequenceByte))
                 If TestSequenceByte = 0 Then
-                    job = "TX: 256 bytes in order"
-                    Main.Add_Text(job)
+                    Main.Add_Text("TX: 256 bytes in order")
                 End If
             Next j
         End If
@@ -526,34 +499,27 @@ ConnectionLostError:
                 Main.RecvExpectedLen = 1
                 Main.RecvExpected = Main.XMIT_STATUS
                 Main.XmitMask = Main.XmitMask And (Not Main.XMIT_STATUS)
-                job = "TX: Requesting Status"
-                Main.Add_Text(job)
-                job = "?"
-                Main.Send_Message(job)
+                Main.Add_Text("TX: Requesting Status")
+                Main.Send_Message("?")
             Else
                 If Main.XmitMask And Main.XMIT_REVISION Then
-                    job = "TX: Requesting Revision"
-                    Main.Add_Text(job)
+                    Main.Add_Text("TX: Requesting Revision")
                     Main.ResponseWaitTime = 25
                     Main.RecvExpectedLen = 1
                     Main.RecvExpected = Main.XMIT_REVISION
                     Main.XmitMask = Main.XmitMask And (Not Main.XMIT_REVISION)
-                    job = "R"
-                    Main.Send_Message(job)
+                    Main.Send_Message("R")
                 Else
                     If Main.XmitMask And Main.XMIT_RUN Then
-                        job = "TX: Requesting RUN Mode"
-                        Main.Add_Text(job)
+                        Main.Add_Text("TX: Requesting RUN Mode")
                         Main.ResponseWaitTime = 105
                         Main.RecvExpectedLen = 1
                         Main.RecvExpected = Main.XMIT_RUN
                         Main.XmitMask = Main.XmitMask And (Not Main.XMIT_RUN)
-                        job = "G"
-                        Main.Send_Message(job)
+                        Main.Send_Message("G")
                     Else
                         If Main.XmitMask And Main.XMIT_FAST_INIT Then
-                            job = "TX: Fast Init"
-                            Main.Add_Text(job)
+                            Main.Add_Text("TX: Fast Init")
                             ' The fast init timeout grows with the interbyte delay. With
                             ' InterByteDelay 5 the value is (15 + 0.5) * 3 = 46.5 ticks, before
                             ' any conversion by the field's type.
@@ -561,23 +527,19 @@ ConnectionLostError:
                             Main.RecvExpectedLen = 1
                             Main.RecvExpected = Main.XMIT_FAST_INIT
                             Main.XmitMask = Main.XmitMask And (Not Main.XMIT_FAST_INIT)
-                            job = "F" & Main.FastInitArguments
-                            Main.Send_Message(job)
+                            Main.Send_Message("F" & Main.FastInitArguments)
                         Else
                             If Main.XmitMask And Main.XMIT_SLOW_INIT Then
-                                job = "TX: Slow Init"
-                                Main.Add_Text(job)
+                                Main.Add_Text("TX: Slow Init")
                                 Main.ResponseWaitTime = 100
                                 Main.RecvExpectedLen = 1
                                 Main.RecvExpected = Main.XMIT_SLOW_INIT
                                 Main.XmitMask = Main.XmitMask And (Not Main.XMIT_SLOW_INIT)
-                                job = "5" & Main.SlowInitArguments
-                                Main.Send_Message(job)
+                                Main.Send_Message("5" & Main.SlowInitArguments)
                             Else
                                 If Main.XmitMask And Main.XMIT_CLEAR Then
                                     If Not Main.InvisibleClear Then
-                                        job = "TX: Clear Buffers"
-                                        Main.Add_Text(job)
+                                        Main.Add_Text("TX: Clear Buffers")
                                         Main.ResponseWaitTime = 25
                                     Else
                                         ' A silent clear waits 250 ticks and prints nothing, and a
@@ -587,70 +549,57 @@ ConnectionLostError:
                                     Main.RecvExpectedLen = 1
                                     Main.RecvExpected = Main.XMIT_CLEAR
                                     Main.XmitMask = Main.XmitMask And (Not Main.XMIT_CLEAR)
-                                    job = "X"
-                                    Main.Send_Message(job)
+                                    Main.Send_Message("X")
                                 Else
                                     If Main.XmitMask And Main.XMIT_KEYWORD Then
-                                        job = "TX: Request Keyword"
-                                        Main.Add_Text(job)
+                                        Main.Add_Text("TX: Request Keyword")
                                         Main.ResponseWaitTime = 25
                                         Main.RecvExpectedLen = 2
                                         Main.RecvExpected = Main.XMIT_KEYWORD
                                         Main.XmitMask = Main.XmitMask And (Not Main.XMIT_KEYWORD)
-                                        job = "K"
-                                        Main.Send_Message(job)
+                                        Main.Send_Message("K")
                                     Else
                                         If Main.XmitMask And Main.XMIT_BAUD Then
-                                            job = "TX: Set Baud Rate"
-                                            Main.Add_Text(job)
+                                            Main.Add_Text("TX: Set Baud Rate")
                                             Main.ResponseWaitTime = 25
                                             Main.RecvExpectedLen = 1
                                             Main.RecvExpected = Main.XMIT_BAUD
                                             Main.XmitMask = Main.XmitMask And (Not Main.XMIT_BAUD)
-                                            job = "B" & Main.BaudArguments
-                                            Main.Send_Message(job)
+                                            Main.Send_Message("B" & Main.BaudArguments)
                                         Else
                                             If Main.XmitMask And Main.XMIT_INTERBYTE Then
-                                                job = "TX: Set Interbyte Delay"
-                                                Main.Add_Text(job)
+                                                Main.Add_Text("TX: Set Interbyte Delay")
                                                 Main.ResponseWaitTime = 25
                                                 Main.RecvExpectedLen = 1
                                                 Main.RecvExpected = Main.XMIT_INTERBYTE
                                                 Main.XmitMask = Main.XmitMask And (Not Main.XMIT_INTERBYTE)
-                                                job = "I" & Main.InterbyteArguments
-                                                Main.Send_Message(job)
+                                                Main.Send_Message("I" & Main.InterbyteArguments)
                                             Else
                                                 If Main.XmitMask And Main.XMIT_VOLTAGE Then
-                                                    job = "TX: Set Voltage Selection"
-                                                    Main.Add_Text(job)
+                                                    Main.Add_Text("TX: Set Voltage Selection")
                                                     Main.ResponseWaitTime = 25
                                                     Main.RecvExpectedLen = 1
                                                     Main.RecvExpected = Main.XMIT_VOLTAGE
                                                     Main.XmitMask = Main.XmitMask And (Not Main.XMIT_VOLTAGE)
-                                                    job = "V" & Main.VoltageArguments
-                                                    Main.Send_Message(job)
+                                                    Main.Send_Message("V" & Main.VoltageArguments)
                                                 Else
                                                     If Main.XmitMask And Main.XMIT_SYSTEM_ID Then
-                                                        job = "TX: Request System ID"
-                                                        Main.Add_Text(job)
+                                                        Main.Add_Text("TX: Request System ID")
                                                         Main.ResponseWaitTime = 25
                                                         Main.RecvExpectedLen = 2
                                                         Main.RecvExpected = Main.XMIT_SYSTEM_ID
                                                         Main.XmitMask = Main.XmitMask And (Not Main.XMIT_SYSTEM_ID)
-                                                        job = "Z"
-                                                        Main.Send_Message(job)
+                                                        Main.Send_Message("Z")
                                                     Else
                                                         If Main.XmitMask And Main.XMIT_PULSE_INIT Then
-                                                            job = "TX: Pulse Init"
-                                                            Main.Add_Text(job)
+                                                            Main.Add_Text("TX: Pulse Init")
                                                             ' With the load-time PulseFastAmount of 1, this is
                                                             ' 15 + 0.01 ticks.
                                                             Main.ResponseWaitTime = 15 + (Main.PulseFastAmount / 100)
                                                             Main.RecvExpectedLen = 1
                                                             Main.RecvExpected = Main.XMIT_PULSE_INIT
                                                             Main.XmitMask = Main.XmitMask And (Not Main.XMIT_PULSE_INIT)
-                                                            job = "f" & Main.FastInitArguments
-                                                            Main.Send_Message(job)
+                                                            Main.Send_Message("f" & Main.FastInitArguments)
                                                         Else
                                                             Main.Waiting = False
                                                         End If
@@ -672,8 +621,7 @@ ConnectionLostError:
             If Main.Waiting Then
                 If Main.ResponseWaitTime = 0 Then
                     If Not Main.InvisibleClear Then
-                        job = "ISO-14230 Box Not Responding."
-                        Main.Add_Text(job)
+                        Main.Add_Text("ISO-14230 Box Not Responding.")
                     End If
                     Main.Waiting = False
                 Else
@@ -689,8 +637,7 @@ ConnectionLostError:
             GoTo SkipKilledKLine
         End If
 BackToInitMode:
-        job = "Going back to init mode..."
-        Main.Add_Text(job)
+        Main.Add_Text("Going back to init mode...")
         Main.RunMode = False
         commPort.DtrEnable = False
         If Main.TestMode Then
@@ -723,8 +670,7 @@ SkipKilledKLine:
             RecvString = ""
         End If
         If Len(RecvString) >= commPort.ReadBufferSize Then
-            job = "PC RX Buffer Overflow"
-            Main.Add_Text(job)
+            Main.Add_Text("PC RX Buffer Overflow")
             GoTo BackToInitMode
         End If
 
@@ -744,13 +690,11 @@ SkipKilledKLine:
                                 Else
                                     ' After 255 the next expected value is 0, so one complete
                                     ' 0..255 run is logged each time the sequence wraps.
-                                    job = "RX: 256 bytes in order (test mode)"
-                                    Main.Add_Text(job)
+                                    Main.Add_Text("RX: 256 bytes in order (test mode)")
                                     Main.TestChar = 0
                                 End If
                             Else
-                                job = "RX: " & Hex(Asc(VB.Left(RecvString, 1))) & " Expected " & Hex(Main.TestChar) & " (test mode error!)"
-                                Main.Add_Text(job)
+                                Main.Add_Text("RX: " & Hex(Asc(VB.Left(RecvString, 1))) & " Expected " & Hex(Main.TestChar) & " (test mode error!)")
                                 GoTo BackToInitMode
                             End If
                         Else
@@ -779,8 +723,7 @@ SkipKilledKLine:
                         Loop
                         message = message & " " & HexString
                     Next
-                    job = message
-                    Main.Add_Text(job)
+                    Main.Add_Text(message)
                 End If
             Else
                 ' Outside RUN mode, every received byte is handed to ProcessInitMode.
@@ -793,7 +736,6 @@ EndOfTick:
     End Sub
     Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         Dim job As String = ""
-        Dim Cnt As Short
         If Main.Quit Then Exit Sub
         If Main.Waiting Then
             Exit Sub
@@ -821,8 +763,7 @@ EndOfTick:
                 ' false.
                 If Main.SendQuery Or Main.BaudRateChanged Or Main.InterByteChanged Or Main.VoltageSelectionChanged Then
                     If commPort.DtrEnable Then
-                        job = "Going back to Init mode..."
-                        Main.Add_Text(job)
+                        Main.Add_Text("Going back to Init mode...")
                         commPort.DtrEnable = False
                     End If
                 End If
@@ -833,9 +774,6 @@ EndOfTick:
             ' The baud rate is sent as high byte then low byte. For example, 10400 gives Chr(40) &
             ' Chr(160). Rates above 10417 queue no command, but the changed flag is still cleared.
             If Main.BaudRate <= 10417 Then
-                job = VB.Chr(VB.Int(Main.BaudRate / 256) And 255)
-                job = job & VB.Chr(Main.BaudRate And 255)
-                Cnt = 0
                 If Main.Quit Then Exit Sub
                 If Not commPort.CtsHolding Then
                     Exit Sub
@@ -843,7 +781,7 @@ EndOfTick:
                 If commPort.DsrHolding Then
                     Exit Sub
                 End If
-                Main.BaudArguments = job
+                Main.BaudArguments = VB.Chr(VB.Int(Main.BaudRate / 256) And 255) & VB.Chr(Main.BaudRate And 255)
                 Main.XmitMask = Main.XmitMask Or Main.XMIT_BAUD
             End If
         End If
@@ -853,8 +791,6 @@ EndOfTick:
         If Main.Quit Then Exit Sub
         If Main.InterByteChanged And Not Main.RunMode And Not Main.Quit Then
             Main.InterByteChanged = False
-            job = VB.Chr(Main.InterByteDelay)
-            Cnt = 0
             If Main.Quit Then Exit Sub
             If Not commPort.CtsHolding Then
                 Exit Sub
@@ -862,7 +798,7 @@ EndOfTick:
             If commPort.DsrHolding Then
                 Exit Sub
             End If
-            Main.InterbyteArguments = job
+            Main.InterbyteArguments = VB.Chr(Main.InterByteDelay)
             Main.XmitMask = Main.XmitMask Or Main.XMIT_INTERBYTE
         End If
         If Main.Quit Then Exit Sub
@@ -902,13 +838,11 @@ EndOfTick:
         Exit Sub
 PortError:
         On Error Resume Next
-        Cnt = 0
     End Sub
     Sub SendTesterPresent()
         Dim mystr As String
         Dim Bite As Integer
         Dim full_checksum As Integer
-        Dim job As String
         If Not Main.TesterPresent Then Exit Sub
         If Not Main.Loaded Then Exit Sub
         If Not Main.RunMode Then Exit Sub
@@ -926,7 +860,6 @@ PortError:
             Main.RecvDataStamp = Main.HundredMsec
             Dim i2 As Integer
             Dim i3 As Integer
-            Dim message2 As String
             ' use the custom test present message
             If Main.CustomTesterPresent And Main.TesterPresent Then
                 If Main.Tester_Present_Message < 1 Then
@@ -945,8 +878,7 @@ PortError:
                 Next i2
                 FileClose(1)
                 On Error Resume Next
-                message2 = "TX: " & Main.sStr
-                Main.Add_Text(message2)
+                Main.Add_Text("TX: " & Main.sStr)
                 ' The stored message is read as two hex digits per byte with one separator between
                 ' them. For example, "81 10 F1 3E C0" sends five bytes.
                 For i3 = 1 To Len(Main.sStr) Step 3
@@ -994,8 +926,7 @@ CloseMessageFileError:
                     End While
                     If Main.Quit Then Exit Sub
                     commPort.Write(mystr)
-                    job = Main.sStr & " " & Hex(full_checksum)
-                    Main.Add_Text(job)
+                    Main.Add_Text(Main.sStr & " " & Hex(full_checksum))
                 End If
             End If
         End If
