@@ -168,9 +168,9 @@ OPEN_PORT_FAILED:
 	Private Sub fConfigure_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		Dim i As Short
 		Dim j As Short
-		Dim Dummy As Boolean
+		Dim PortListed As Boolean
 		
-		Dummy = False
+		PortListed = False
 		' JustGotIn stops lbCOM_SelectedIndexChanged from closing and renaming the port while the
 		' list is filled.
 		JustGotIn = True
@@ -259,14 +259,14 @@ OPEN_PORT_FAILED:
 				' For "COM12", Mid from character 4 gives "12" and Val gives 12.
 				If j = Val(Mid(fTopForm.commPort.PortName, 4)) Then
 					lbCOM.SelectedIndex = i - 1
-					Dummy = True
+					PortListed = True
 				End If
 			End If
 		Next j
 		' If the current port is not listed, the first listed one is chosen, and the port is
 		' closed and renamed. It stays red until Enable COM opens it. An empty list leaves the
 		' port untouched.
-		If i > 0 And Not (Dummy) Then
+		If i > 0 And Not (PortListed) Then
 			lbCOM.SelectedIndex = 0
 			If fTopForm.commPort.IsOpen Then
 				fTopForm.commPort.Close()

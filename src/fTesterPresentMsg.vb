@@ -88,7 +88,7 @@ OpenKeyWordProtocol2000ListFileError:
 	
 	Private Sub Text2_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text2.TextChanged
 		Dim Count As Integer
-		Dim Current_Character As Short
+		Dim Current_Message As Short
 		
 		On Error GoTo Text1Error
 		
@@ -124,13 +124,13 @@ Continue_Processing:
 		Text2.BackColor = Color.White
 		
 		Count = 0
-		Current_Character = 1
+		Current_Message = 1
 		' This stops on the CR that ends the line before the wanted one. Used as a 0-based start,
 		' it points just past that CR. Message 1 starts at 0.
-		Do While Current_Character <> Tester_Present_Message
+		Do While Current_Message <> Tester_Present_Message
 			If Count < VB.Len(Text1.Text) Then
 				Count = Count + 1
-				If VB.Mid(Text1.Text, Count, 1) = Chr(13) Then Current_Character = Current_Character + 1
+				If VB.Mid(Text1.Text, Count, 1) = Chr(13) Then Current_Message = Current_Message + 1
 			Else
 				GoTo CharacterWasNotFoundError
 			End If
@@ -140,10 +140,10 @@ Continue_Processing:
 		
 		' This extends the selection through the CR that closes the line, or to the end of the
 		' text.
-		Do While Current_Character = Tester_Present_Message
+		Do While Current_Message = Tester_Present_Message
 			If Count < VB.Len(Text1.Text) Then
 				Count = Count + 1
-				If VB.Mid(Text1.Text, Count, 1) = Chr(13) Then Current_Character = Current_Character + 1
+				If VB.Mid(Text1.Text, Count, 1) = Chr(13) Then Current_Message = Current_Message + 1
 			Else
 				Exit Do
 			End If

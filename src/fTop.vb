@@ -134,7 +134,7 @@ ConnectionLostError:
         fTesterPresentMsg.Focus()
     End Sub
     Private Sub bBtn6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bBtn6.Click
-        Dim job As String
+        Dim InitLetter As String
         On Error GoTo ConnectionLostError
         If Not commPort.IsOpen Then
             MsgBox("Need to open COM port first.")
@@ -163,22 +163,22 @@ ConnectionLostError:
             ' "5" for slow init, followed by the source and target addresses.
             If Main.Functional Then
                 If Main.AlternateMethod Then
-                    job = "f"
+                    InitLetter = "f"
                 Else
-                    job = "F"
+                    InitLetter = "F"
                 End If
             Else
                 If Main.AlternateMethod Then
-                    job = "p"
+                    InitLetter = "p"
                 Else
-                    job = "P"
+                    InitLetter = "P"
                 End If
             End If
             If Main.FastInit Then
-                Main.FastInitArguments = job & VB.Chr(Main.Source_Address) & VB.Chr(Main.Target_Address)
+                Main.FastInitArguments = InitLetter & VB.Chr(Main.Source_Address) & VB.Chr(Main.Target_Address)
                 Main.XmitMask = Main.XmitMask Or Main.XMIT_FAST_INIT
             Else
-                Main.SlowInitArguments = job & VB.Chr(Main.Source_Address) & VB.Chr(Main.Target_Address)
+                Main.SlowInitArguments = InitLetter & VB.Chr(Main.Source_Address) & VB.Chr(Main.Target_Address)
                 Main.XmitMask = Main.XmitMask Or Main.XMIT_SLOW_INIT
             End If
         End If
@@ -735,7 +735,7 @@ EndOfTick:
         Main.in_Timer2 = False
     End Sub
     Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
-        Dim job As String = ""
+        Dim Arguments As String = ""
         If Main.Quit Then Exit Sub
         If Main.Waiting Then
             Exit Sub
@@ -810,13 +810,13 @@ EndOfTick:
             ' Voltage_Selection 1, 2 and 3 map to argument bytes 0, 12 and 24. Any other value is
             ' sent as 0.
             If Main.Voltage_Selection = 1 Then
-                job = VB.Chr(0)
+                Arguments = VB.Chr(0)
             ElseIf Main.Voltage_Selection = 2 Then
-                job = VB.Chr(12)
+                Arguments = VB.Chr(12)
             ElseIf Main.Voltage_Selection = 3 Then
-                job = VB.Chr(24)
+                Arguments = VB.Chr(24)
             Else
-                job = VB.Chr(0)
+                Arguments = VB.Chr(0)
             End If
             If Not commPort.CtsHolding Then
                 Exit Sub
@@ -825,7 +825,7 @@ EndOfTick:
             If commPort.DsrHolding Then
                 Exit Sub
             End If
-            Main.VoltageArguments = job
+            Main.VoltageArguments = Arguments
             Main.XmitMask = Main.XmitMask Or Main.XMIT_VOLTAGE
         End If
         If Main.Quit Then Exit Sub
@@ -840,8 +840,8 @@ PortError:
         On Error Resume Next
     End Sub
     Sub SendTesterPresent()
-        Dim mystr As String
-        Dim Bite As Integer
+        Dim Frame As String
+        Dim FormatByte As Integer
         Dim full_checksum As Integer
         If Not Main.TesterPresent Then Exit Sub
         If Not Main.Loaded Then Exit Sub
@@ -906,26 +906,26 @@ CloseMessageFileError:
             If Main.TesterPresent Then
                 If commPort.IsOpen Then
                     If Main.Functional Then
-                        Bite = &HC1%
+                        FormatByte = &HC1%
                     Else
-                        Bite = &H81%
+                        FormatByte = &H81%
                     End If
                     ' This is a fixed 4-byte tester-present frame plus a one-byte checksum: the
                     ' format byte (&HC1 if Functional, else &H81), target, source and &H3E.
-                    Main.sStr = "TX: " & Hex(Bite) & " " & Hex(Main.Target_Address) & " " & Hex(Main.Source_Address) & " 3E"
-                    mystr = VB.Chr(Bite) & VB.Chr(Main.Target_Address) & VB.Chr(Main.Source_Address) & ">"
-                    full_checksum = Bite + Main.Source_Address + Main.Target_Address + &H3E%
+                    Main.sStr = "TX: " & Hex(FormatByte) & " " & Hex(Main.Target_Address) & " " & Hex(Main.Source_Address) & " 3E"
+                    Frame = VB.Chr(FormatByte) & VB.Chr(Main.Target_Address) & VB.Chr(Main.Source_Address) & ">"
+                    full_checksum = FormatByte + Main.Source_Address + Main.Target_Address + &H3E%
                     ' The checksum is the byte sum modulo 256. For example, &H81 + &H10 + &HF1 +
                     ' &H3E = 448, and 448 - 256 = 192 = &HC0.
                     While full_checksum > 255
                         full_checksum = full_checksum - 256
                     End While
-                    mystr = mystr & VB.Chr(full_checksum)
+                    Frame = Frame & VB.Chr(full_checksum)
                     While Not commPort.CtsHolding And Not Main.Quit
                         System.Windows.Forms.Application.DoEvents()
                     End While
                     If Main.Quit Then Exit Sub
-                    commPort.Write(mystr)
+                    commPort.Write(Frame)
                     Main.Add_Text(Main.sStr & " " & Hex(full_checksum))
                 End If
             End If
