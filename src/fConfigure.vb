@@ -23,7 +23,6 @@ Friend Class fConfigure
 		fTopForm.commPort.BaudRate = 19200
 		fTopForm.commPort.RtsEnable = True
         fTopForm.commPort.Encoding = System.Text.Encoding.Default
-		'UPGRADE_WARNING: Couldn't resolve default property of object fTopForm.commPort.HandShake. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		fTopForm.commPort.Handshake = IO.Ports.Handshake.RequestToSend
 		
 		fTopForm.commPort.Open()
@@ -185,13 +184,10 @@ OPEN_PORT_FAILED:
 			
 			Combo1.SelectedIndex = Voltage_Selection - 1
 		Else
-			'UPGRADE_WARNING: Couldn't resolve default property of object IgnoreVoltageSelChange. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			IgnoreVoltageSelChange = True
 			Combo1.SelectedIndex = 0
 		End If
-		'UPGRADE_WARNING: Couldn't resolve default property of object Combo1.Text. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		Combo1.Text = Microsoft.VisualBasic.Compatibility.VB6.Support.GetItemString(Combo1, Combo1.SelectedIndex)
-		'UPGRADE_WARNING: Couldn't resolve default property of object IgnoreVoltageSelChange. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		IgnoreVoltageSelChange = False
 		
 		If FastInit Then
@@ -230,13 +226,9 @@ OPEN_PORT_FAILED:
 		End If
 		
 		
-		'UPGRADE_WARNING: Couldn't resolve default property of object Hex$(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		tSourceAddr.Text = Hex(Source_Address)
-		'UPGRADE_WARNING: Couldn't resolve default property of object Hex$(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		tTargetAddr.Text = Hex(Target_Address)
-		'UPGRADE_WARNING: Couldn't resolve default property of object Format$(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		tBaud.Text = Microsoft.VisualBasic.Compatibility.VB6.Format(BaudRate, "#0")
-		'UPGRADE_WARNING: Couldn't resolve default property of object Format$(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		tInter.Text = Microsoft.VisualBasic.Compatibility.VB6.Format(InterByteDelay, "#0")
 
         tPulseAmount.Text = Microsoft.VisualBasic.Compatibility.VB6.Format(PulseFastAmount, "#0")
@@ -254,7 +246,6 @@ OPEN_PORT_FAILED:
 			If goodport(j) Then
 				
 				i = i + 1
-				'UPGRADE_WARNING: Couldn't resolve default property of object Format$(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 				lbCOM.Items.Add("COM" & Microsoft.VisualBasic.Compatibility.VB6.Format(j, "#0"))
 				' For "COM12", Mid from character 4 gives "12" and Val gives 12.
 				If j = Val(Mid(fTopForm.commPort.PortName, 4)) Then
@@ -273,7 +264,6 @@ OPEN_PORT_FAILED:
 			End If
             ' PortName cannot be set on an open port, which is why the port was closed just above.
             On Error GoTo CHANGE_BAD
-            'UPGRADE_WARNING: Couldn't resolve default property of object lbCOM.List(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             fTopForm.commPort.PortName = lbCOM.Items(lbCOM.SelectedIndex)
             On Error Resume Next
             lbCOM.BackColor = Color.Red
@@ -452,7 +442,6 @@ TOO_SMALL_OR_BIG:
         If fTopForm.commPort.IsOpen() Then
             fTopForm.commPort.Close()
         End If
-        'UPGRADE_WARNING: Couldn't resolve default property of object fConfigure.lbCOM.List(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         fTopForm.commPort.PortName = lbCOM.Items(lbCOM.SelectedIndex)
         ' Red because the port is now closed until Enable COM reopens it.
         lbCOM.BackColor = Color.Red
